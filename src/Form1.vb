@@ -218,7 +218,7 @@ Public Class Form1
 
         TxBuffer = System.Text.Encoding.ASCII.GetBytes(s)
 
-        ep = New IPEndPoint(IPAddress.Broadcast, 8001)
+        ep = New IPEndPoint(IPAddress.Parse(My.Settings.DeviceAddress), 8001)
 
         UDP_Tx.Send(TxBuffer, TxBuffer.Length, ep)
 
@@ -276,7 +276,7 @@ Public Class Form1
 
         ListView1.Items.Clear()
 
-        ep = New IPEndPoint(IPAddress.Broadcast, 8001)
+        ep = New IPEndPoint(IPAddress.Parse(My.Settings.DeviceAddress), 8001)
 
         UDP_Tx.Send(Tx, Tx.Length, ep)
 
