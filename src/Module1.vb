@@ -25,8 +25,8 @@ Module Module1
             ok = False
             GoTo ende
         End If
-        ' Only the upper bound is checked, and Val reads an empty or non-numeric part as 0.
-        If Val(a(0)) > 255 Or Val(a(1)) > 255 Or Val(a(2)) > 255 Or Val(a(3)) > 255 Then
+        ' Each part must be a whole number from 0 to 255: an empty, negative or non-numeric part is refused.
+        If Not Byte.TryParse(a(0), Nothing) Or Not Byte.TryParse(a(1), Nothing) Or Not Byte.TryParse(a(2), Nothing) Or Not Byte.TryParse(a(3), Nothing) Then
             MsgBox("Error 2 in " & what & " " & txt & " , please check Format !", MsgBoxStyle.Critical, "")
             ok = False
             GoTo ende

@@ -135,6 +135,8 @@ Public Class FormTests
         Assert.False(ok)
         Using d As Devices = StandIn(), f As Form1 = Opened()
             f.ListView1.Items(0).Selected = True
+            f.txtIP.Text = "192.168.100"
+            Assert.StartsWith("Error 2 in IP-Adress 192.168.100.", BoxText(AddressOf f.Button2.PerformClick))
             f.txtIP.Text = "192.168.100.31"
             f.txtGateway.Text = "192.168.100.300"
             Assert.Equal("Error 2 in Gateway 192.168.100.300 , please check Format !", BoxText(AddressOf f.Button2.PerformClick))
@@ -156,6 +158,9 @@ Public Class FormTests
                                                unit.Send(Encoding.ASCII.GetBytes("1001 5 0" & vbNullChar), 9, from)
                                            End Sub)
             f.lblSernum.Text = "1001"
+            f.txtIP.Text = "192.168.100.31"
+            f.txtMask.Text = "255.255.255.0"
+            f.txtGateway.Text = "192.168.100.1"
             f.Panel1.Visible = True
             Assert.Equal("Config Error", BoxText(AddressOf f.Button2.PerformClick))
             Assert.True(refusal.IsCompleted)
