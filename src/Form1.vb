@@ -218,6 +218,13 @@ Public Class Form1
 
         TxBuffer = System.Text.Encoding.ASCII.GetBytes(s)
 
+        ' Stops a scan still running and drops the search replies it has not read, so that only the
+        ' unit's answer is read below; the rescan at the end lists the units again.
+        Timer1.Enabled = False
+        Do While UDP_Tx.Available > 0
+            UDP_Tx.Receive(ep)
+        Loop
+
         ep = New IPEndPoint(IPAddress.Parse(My.Settings.DeviceAddress), 8001)
 
         UDP_Tx.Send(TxBuffer, TxBuffer.Length, ep)
