@@ -191,30 +191,34 @@ Public Class Form1
         s = s & "5 "
         s = s & IIf(chkDHCP.Checked, "1", "0") & " "
 
-        ' When ok comes back False the button is re-enabled and nothing is sent.
-        txtIP.Text = parseIP(txtIP.Text, "IP-Adress", ok)
+        ' When ok comes back False the button is re-enabled and nothing is sent. The address is sent as
+        ' parseIP gives it: the masked box would fit it back into its three-digit parts.
+        ss = parseIP(txtIP.Text, "IP-Adress", ok)
+        txtIP.Text = ss
         If ok = False Then
             Button2.Enabled = True
             Exit Sub
         End If
 
-        s = s & txtIP.Text & " "
+        s = s & ss & " "
 
-        txtMask.Text = parseIP(txtMask.Text, "Mask", ok)
+        ss = parseIP(txtMask.Text, "Mask", ok)
+        txtMask.Text = ss
         If ok = False Then
             Button2.Enabled = True
             Exit Sub
         End If
 
-        s = s & txtMask.Text & " "
+        s = s & ss & " "
 
-        txtGateway.Text = parseIP(txtGateway.Text, "Gateway", ok)
+        ss = parseIP(txtGateway.Text, "Gateway", ok)
+        txtGateway.Text = ss
         If ok = False Then
             Button2.Enabled = True
             Exit Sub
         End If
 
-        s = s & txtGateway.Text
+        s = s & ss
 
         TxBuffer = System.Text.Encoding.ASCII.GetBytes(s)
 

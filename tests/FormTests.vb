@@ -116,14 +116,15 @@ Public Class FormTests
     Public Sub OkSendsTheConfigurationAndTheRescanListsIt()
         Using d As Devices = StandIn(), f As Form1 = Opened()
             f.ListView1.Items(0).Selected = True
-            f.txtIP.Text = "192.168.100.31"
+            ' 192.168.1.31 as it is typed into the mask.
+            f.txtIP.Text = "192.168.  1. 31"
             Dim waited As Boolean
             AddHandler f.lblWait.VisibleChanged, Sub() waited = waited OrElse f.lblWait.Visible
             Assert.Null(BoxText(AddressOf f.Button2.PerformClick))
             Assert.True(waited)
             Assert.False(f.lblWait.Visible)
             Scanned(f)
-            Assert.Equal("192.168.100.31", f.ListView1.Items(0).SubItems(3).Text)
+            Assert.Equal("192.168.1.31", f.ListView1.Items(0).SubItems(3).Text)
         End Using
     End Sub
 
