@@ -178,7 +178,7 @@ Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Dim s, ss, sdhcp As String
+        Dim s, ss, sResult As String
         Dim n As Integer
         Dim TxBuffer(), Rx() As Byte
         Dim ok As Boolean
@@ -252,11 +252,11 @@ Public Class Form1
 
         ' Outcome comes from the last two characters: " 1" succeeds silently, " 0" reports an
         ' error, and anything else, including a timeout message, is shown as is.
-        sdhcp = Mid(ss, ss.Length - 1, 2)
+        sResult = Mid(ss, ss.Length - 1, 2)
 
-        If sdhcp = " 1" Then
+        If sResult = " 1" Then
 
-        ElseIf sdhcp = " 0" Then
+        ElseIf sResult = " 0" Then
 
             MsgBox("Config Error", MsgBoxStyle.Critical, "")
 
