@@ -133,14 +133,12 @@ Public Class Form1
     Private Sub ListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles ListView1.ItemSelectionChanged
 
         Dim s As String
-        Dim NCnt, n As Integer
+        Dim n As Integer
 
         s = e.Item.Text
 
-        NCnt = BeckCnt
-
         ' The first unit whose serial matches fills the panel; no match hides it.
-        For n = 0 To NCnt
+        For n = 0 To BeckCnt
 
             If BECK(n).SerNum = s Then
 
@@ -179,7 +177,6 @@ Public Class Form1
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         Dim s, ss, sResult As String
-        Dim n As Integer
         Dim TxBuffer(), Rx() As Byte
         Dim ok As Boolean
 
