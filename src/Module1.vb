@@ -5,8 +5,6 @@ Module Module1
     Public BeckSel As Integer
 
     Structure sBECK
-        ' Fields for the sBECK type.
-
         Public SerNum, Name, IP, Mask, Gateway As String
         Public DHCP As Boolean
         Public OSVersion, MACadress, ProzessorName As String
